@@ -69,7 +69,7 @@ Public Class JobTests
 
     Private ReadOnly data As StandInFixture
     Private ReadOnly company As String
-    Private dialogs As New List(Of String)
+    Private ReadOnly dialogs As New List(Of String)
 
     Public Sub New(data As StandInFixture)
         Me.data = data
