@@ -23,7 +23,7 @@ Public Class StandInFixture
         Next
     End Sub
 
-    Private Function Connect(company As String) As SqliteConnection
+    Public Function Connect(company As String) As SqliteConnection
         Dim db As New SqliteConnection("Data Source=" & Path.Combine(Folder, company & ".db"))
         db.Open()
         Return db
@@ -108,7 +108,7 @@ Public Class JobTests
     ' A program that ends in End runs as its own process under the display.
     Private Function StartProgram(code As String) As Process
         data.WriteSettings(StandInFixture.Here, company, code)
-        Return Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StandInFixture.Here, "PriteDex.exe") & """") With {.UseShellExecute = False})
+        Return Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(StandInFixture.Here, "PriteDex.exe") & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
     End Function
 
     Private Shared Sub XDoTool(arguments As String)
@@ -198,10 +198,21 @@ Public Class JobTests
     End Sub
 
     <Fact>
-    Public Sub AnAccountNotInAccmastEndsTheProgramBeforeAWindowShows()
+    Public Sub AnAccountThatIsNotLoadedEndsTheProgramBeforeAWindowShows()
         Using program = StartProgram("NOSUCH")
             Assert.True(program.WaitForExit(20000))
             Assert.Equal(0, program.ExitCode)
+        End Using
+        ' A failed lookup shows its message, then ends the program the same way.
+        Using db = data.Connect(company)
+            Call New SqliteCommand("drop table accmast", db).ExecuteNonQuery()
+        End Using
+        Using program = StartProgram(StandInFixture.Accode)
+            XDoTool("search --sync --onlyvisible --name PriteDex")
+            Thread.Sleep(1500)   ' the window manager's focus
+            XDoTool("key Return")
+            Assert.True(program.WaitForExit(20000))
+            Assert.DoesNotContain("NullReferenceException", program.StandardOutput.ReadToEnd())
         End Using
     End Sub
 End Class
